@@ -1,4 +1,4 @@
-<%@ Page Language="vb" AutoEventWireup="false" CodeFile="Default.aspx.vb" Inherits="upgrades_reencrypt7580_Default" ViewStateEncryptionMode="Always" %>
+<%@ Page Language="vb" AutoEventWireup="false" CodeBehind="Default.aspx.vb" Inherits="upgrades_reencrypt7580_Default" ViewStateEncryptionMode="Always" %>
 
 <!DOCTYPE html>
 
