@@ -18,6 +18,7 @@ error_log stderr;
 events {}
 http {
     access_log off;
+    charset utf-8;
     client_body_temp_path $run;
     fastcgi_temp_path $run;
     server {
