@@ -19,8 +19,19 @@ Module Site
         Public Body As String
     End Class
 
+    ''' <summary>
+    ''' Loads the page. Mono loses now and then a request that reaches it while it restarts the
+    ''' application after web.config is saved: then the page is asked for again.
+    ''' </summary>
     Public Function GetPage() As Reply
-        Return Send(Nothing)
+        For attempt As Integer = 1 To 3
+            Try
+                Dim page As Reply = Send(Nothing, 15000)
+                If page.Status <> 502 AndAlso page.Status <> 504 Then Return page
+            Catch e As WebException When e.Status = WebExceptionStatus.Timeout AndAlso attempt < 3
+            End Try
+        Next
+        Throw New TimeoutException("The host does not answer " & PagePath)
     End Function
 
     ''' <summary>Posts the page back as its client script does: __doPostBack(target, argument).</summary>
@@ -32,9 +43,10 @@ Module Site
         Return Send(String.Join("&", form))
     End Function
 
-    Private Function Send(form As String) As Reply
+    Private Function Send(form As String, Optional timeout As Integer = 100000) As Reply
         Dim request As HttpWebRequest = WebRequest.CreateHttp(Address & PagePath)
         request.AllowAutoRedirect = False
+        request.Timeout = timeout
         If form IsNot Nothing Then
             request.Method = "POST"
             request.ContentType = "application/x-www-form-urlencoded"
@@ -55,20 +67,14 @@ Module Site
         End Using
     End Function
 
-    ''' <summary>The status image of each row that a response's grid shows, by table name.</summary>
+    ''' <summary>Each row that a response's grid shows: table name, record count and status image.</summary>
     Public Function Rows(page As Reply) As List(Of String())
         Return Regex.Matches(page.Body, "<tr>\s*<td>(\w+)</td><td>(\d+)</td><td[^>]*>\s*<img id=""\w+""(?: src=""([^""]*)"")?").
             Cast(Of Match)().Select(Function(m) {m.Groups(1).Value, m.Groups(2).Value, m.Groups(3).Value}).ToList()
     End Function
 
-    Public Function OpenDatabase() As SqliteConnection
-        Dim connection As New SqliteConnection("Data Source=" & DatabaseFile)
-        connection.Open()
-        Return connection
-    End Function
-
     Public Function Query(sql As String, ParamArray values As Object()) As DataTable
-        Using connection As SqliteConnection = OpenDatabase(), command As New SqliteCommand(sql, connection), adapter As New SqliteDataAdapter(command)
+        Using connection As New SqliteConnection("Data Source=" & DatabaseFile), command As New SqliteCommand(sql, connection), adapter As New SqliteDataAdapter(command)
             For index As Integer = 0 To values.Length - 1
                 command.Parameters.AddWithValue("@" & index, values(index))
             Next
@@ -92,11 +98,8 @@ Module Site
 
         Public Sub Dispose() Implements IDisposable.Dispose
             System.IO.File.WriteAllBytes(path, content)
-            ' A saved web.config restarts the application: wait until the page answers again.
-            For attempt As Integer = 1 To 60
-                If GetPage().Status <> 500 Then Exit For
-                Threading.Thread.Sleep(1000)
-            Next
+            ' A saved web.config restarts the application: the next test begins when it answers again.
+            GetPage()
         End Sub
     End Class
 
