@@ -190,8 +190,9 @@ Namespace Passwordstate
                     adapter.Fill(rows)
                 End Using
 
+                Dim update As String = "UPDATE " & table & " SET " & String.Join(", ", columns.Select(Function(column) column & " = @" & column)) & " WHERE " & key & " = @key"
                 For Each row As DataRow In rows.Rows
-                    Using command As New SqliteCommand("UPDATE " & table & " SET " & String.Join(", ", columns.Select(Function(column) column & " = @" & column)) & " WHERE " & key & " = @key", connection, transaction)
+                    Using command As New SqliteCommand(update, connection, transaction)
                         command.Parameters.AddWithValue("@key", row(key))
                         For Each column As String In columns
                             Dim value As String = row(column).ToString()
