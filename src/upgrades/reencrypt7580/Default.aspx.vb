@@ -28,9 +28,9 @@ Partial Class upgrades_reencrypt7580_Default
                 Response.Redirect("/help/appsettingsencrypted.aspx", True)
             End If
 
-            ' The string converts to 3600 seconds (60 minutes), the same limit as the
+            ' 3600 seconds is 60 minutes, the same limit as the
             ' ExecutionTimeout value on the next lines.
-            Server.ScriptTimeout = "3600"
+            Server.ScriptTimeout = 3600
             Dim httpRuntimeSection As New HttpRuntimeSection()
             httpRuntimeSection.ExecutionTimeout = TimeSpan.FromMinutes(60)
 
@@ -40,7 +40,7 @@ Partial Class upgrades_reencrypt7580_Default
         Else
             ' Each table is handled in its own postback, so the 60-minute script timeout applies
             ' to one table at a time rather than the whole run.
-            Server.ScriptTimeout = "3600"
+            Server.ScriptTimeout = 3600
             Dim httpRuntimeSection As New HttpRuntimeSection()
             httpRuntimeSection.ExecutionTimeout = TimeSpan.FromMinutes(60)
 
