@@ -54,14 +54,9 @@ Partial Class upgrades_reencrypt7580_Default
         Dim retVal As Boolean = False
         Dim configTxt As String = ""
         Dim path As String = ""
-        Dim config As System.Configuration.Configuration
-        Dim apps As AppSettingsSection
-
-        config = WebConfigurationManager.OpenWebConfiguration("~")
-        apps = TryCast(config.GetSection("appSettings"), AppSettingsSection)
 
         ' MapPath("/web.config") resolves from the site root, not the application root given by
-        ' "~" above.
+        ' "~".
         path = System.Web.HttpContext.Current.Server.MapPath("/web.config")
         Dim objReader As System.IO.StreamReader = System.IO.File.OpenText(path)
         configTxt = objReader.ReadToEnd
